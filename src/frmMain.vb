@@ -42,11 +42,13 @@ Public Class frmMain
                 AppendToLog()
                 AppendToLog("dir """ & "C:\Documents and Settings\" & mWindowsUser & "\Contacts\" & CStr(lstAccounts.SelectedItem) & """")
                 'Clear the friends list
-                Dim tmpFiles() As String = Directory.GetFiles("C:\Documents and Settings\" & mWindowsUser & "\Contacts\" & CStr(lstAccounts.SelectedItem))
-                For VBTmpLoop As Integer = LBound(tmpFiles) To UBound(tmpFiles)
-                    AppendToLog("del """ & tmpFiles(VBTmpLoop) & """", True)
-                    File.Delete(tmpFiles(VBTmpLoop))
-                Next
+                If Directory.Exists("C:\Documents and Settings\" & mWindowsUser & "\Contacts\" & CStr(lstAccounts.SelectedItem)) Then
+                    Dim tmpFiles() As String = Directory.GetFiles("C:\Documents and Settings\" & mWindowsUser & "\Contacts\" & CStr(lstAccounts.SelectedItem))
+                    For VBTmpLoop As Integer = LBound(tmpFiles) To UBound(tmpFiles)
+                        AppendToLog("del """ & tmpFiles(VBTmpLoop) & """", True)
+                        File.Delete(tmpFiles(VBTmpLoop))
+                    Next
+                End If
 
                 'OK, that clears any contacts, now clear the cache
                 If Directory.Exists("C:\Documents and Settings\" & mWindowsUser & "\Local Settings\Application Data\Microsoft\Windows Live Contacts\" & CStr(lstAccounts.SelectedItem) & "\real") Then
@@ -165,6 +167,7 @@ Public Class frmMain
             'Disable the proxy
             localKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
             localKey.SetValue("ProxyEnable", CType(0, Int32), Microsoft.Win32.RegistryValueKind.DWord)
+            localKey.Close()
             AppendToLog("Done!", True)
 
             'Finished!
@@ -180,15 +183,19 @@ Public Class frmMain
             localKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\MSNMessenger", True)
 
             'Get rid of the MSN Proxy settings
-            localKey.SetValue("SOCKS4Server", "", Microsoft.Win32.RegistryValueKind.String)
-            localKey.SetValue("UseHTTP", New Byte() {}, Microsoft.Win32.RegistryValueKind.Binary)
-            localKey.SetValue("UseSOCKS4", New Byte() {}, Microsoft.Win32.RegistryValueKind.Binary)
-            localKey.SetValue("UseSOCKS5", New Byte() {}, Microsoft.Win32.RegistryValueKind.Binary)
-            localKey.SetValue("UseTCP", New Byte() {}, Microsoft.Win32.RegistryValueKind.Binary)
+            If localKey IsNot Nothing Then
+                localKey.SetValue("SOCKS4Server", "", Microsoft.Win32.RegistryValueKind.String)
+                localKey.SetValue("UseHTTP", New Byte() {}, Microsoft.Win32.RegistryValueKind.Binary)
+                localKey.SetValue("UseSOCKS4", New Byte() {}, Microsoft.Win32.RegistryValueKind.Binary)
+                localKey.SetValue("UseSOCKS5", New Byte() {}, Microsoft.Win32.RegistryValueKind.Binary)
+                localKey.SetValue("UseTCP", New Byte() {}, Microsoft.Win32.RegistryValueKind.Binary)
+                localKey.Close()
+            End If
 
             'Disable the proxy
             localKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
             localKey.SetValue("ProxyEnable", CType(0, Int32), Microsoft.Win32.RegistryValueKind.DWord)
+            localKey.Close()
 
             AppendToLog("Done!", True)
             'Finished!
@@ -218,12 +225,13 @@ Public Class frmMain
 
             Proc.Start()
             System.Threading.Thread.Sleep(5000)
-            Proc.Kill()
+            If Not Proc.HasExited Then Proc.Kill()
 
             localKey.SetValue("GlobalUserOffline", CType(0, Int32), Microsoft.Win32.RegistryValueKind.DWord)
+            localKey.Close()
             Proc.Start()
             System.Threading.Thread.Sleep(5000)
-            Proc.Kill()
+            If Not Proc.HasExited Then Proc.Kill()
             AppendToLog("Done!", True)
 
             'Flush the DNS cache

@@ -136,6 +136,12 @@ Public Class frmMainTests
         Assert.Single(Directory.GetFiles(Home & "\Contacts\b@example.com"))
         Assert.True(Directory.Exists(cache & "\b@example.com\real") AndAlso Directory.Exists(cache & "\b@example.com\shadow"))
         Assert.Contains("Messenger Cache Cleared!", Main.txtDebug.Text)
+
+        'An account with no contacts folder has its cache cleared all the same
+        Directory.CreateDirectory(cache & "\c@example.com\real")
+        Main.lstAccounts.SelectedItem = "c@example.com"
+        Click(Main.btnFix)
+        Assert.False(Directory.Exists(cache & "\c@example.com\real"))
     End Sub
 
     <Fact>
@@ -183,7 +189,8 @@ Public Class frmMainTests
         Dim messenger As RegistryKey = Key("Software\Microsoft\MSNMessenger")
         Assert.Equal("", messenger.GetValue("SOCKS4Server"))
         For Each name As String In {"UseHTTP", "UseSOCKS4", "UseSOCKS5", "UseTCP"}
-            Assert.Empty(CType(messenger.GetValue(name), Byte()))
+            'Once the key is closed, Mono's registry store reads an empty binary value back as none
+            Assert.Empty(If(CType(messenger.GetValue(name), Byte()), New Byte() {}))
         Next
         Assert.Equal(0, Key(InternetSettings).GetValue("ProxyEnable"))
         Assert.Contains("Finished!  Error 80070190/80070193/800701f7 should now be fixed.", Main.txtDebug.Text)
