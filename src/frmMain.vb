@@ -166,7 +166,7 @@ Public Class frmMain
 
             'Disable the proxy
             localKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
-            localKey.SetValue("ProxyEnable", CType(0, Int32), Microsoft.Win32.RegistryValueKind.DWord)
+            localKey.SetValue("ProxyEnable", 0, Microsoft.Win32.RegistryValueKind.DWord)
             localKey.Close()
             AppendToLog("Done!", True)
 
@@ -194,7 +194,7 @@ Public Class frmMain
 
             'Disable the proxy
             localKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
-            localKey.SetValue("ProxyEnable", CType(0, Int32), Microsoft.Win32.RegistryValueKind.DWord)
+            localKey.SetValue("ProxyEnable", 0, Microsoft.Win32.RegistryValueKind.DWord)
             localKey.Close()
 
             AppendToLog("Done!", True)
@@ -215,7 +215,7 @@ Public Class frmMain
             Dim localKey As RegistryKey
 
             localKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
-            localKey.SetValue("GlobalUserOffline", CType(1, Int32), Microsoft.Win32.RegistryValueKind.DWord)
+            localKey.SetValue("GlobalUserOffline", 1, Microsoft.Win32.RegistryValueKind.DWord)
 
             Dim Proc As New System.Diagnostics.Process
 
@@ -227,7 +227,7 @@ Public Class frmMain
             System.Threading.Thread.Sleep(5000)
             If Not Proc.HasExited Then Proc.Kill()
 
-            localKey.SetValue("GlobalUserOffline", CType(0, Int32), Microsoft.Win32.RegistryValueKind.DWord)
+            localKey.SetValue("GlobalUserOffline", 0, Microsoft.Win32.RegistryValueKind.DWord)
             localKey.Close()
             Proc.Start()
             System.Threading.Thread.Sleep(5000)
@@ -304,7 +304,7 @@ Public Class frmMain
         If Not System.IO.Directory.Exists("C:\Documents and Settings\" & mWindowsUser & "\Local Settings\Application Data\Microsoft\Windows Live Contacts") Then Exit Sub
         Dim dirs() As String = System.IO.Directory.GetDirectories("C:\Documents and Settings\" & mWindowsUser & "\Local Settings\Application Data\Microsoft\Windows Live Contacts")
         For tmpInt = LBound(dirs) To UBound(dirs)
-            tmpDI = New System.IO.DirectoryInfo(CStr(dirs(tmpInt)))
+            tmpDI = New System.IO.DirectoryInfo(dirs(tmpInt))
             lstAccounts.Items.Add(tmpDI.Name)
         Next
 
